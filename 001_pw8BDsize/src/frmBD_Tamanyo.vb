@@ -1,0 +1,61 @@
+Public Class frmBD_Tamanyo
+    Private FileName As String = "pw8BD_size.log"
+
+    Private Sub butSalir_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butSalir.Click
+        Me.Close()
+    End Sub
+
+    Private Sub frmBD_Tamanyo_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        Try
+            Dim sTemp, sServer As String
+            Dim cons As Microsoft.SqlServer.Management.Common.ServerConnection
+            Dim srv As Microsoft.SqlServer.Management.Smo.Server
+            Dim db As Microsoft.SqlServer.Management.Smo.Database
+            sServer = "/svr:"
+            sTemp = "/db:"
+            For Each argument As String In My.Application.CommandLineArgs
+                ' Only the prefix is lowercased for matching; the value keeps its case. A repeated
+                ' switch overwrites the earlier one.
+                If argument.ToLower.StartsWith(sServer) Then
+                    lblServer.Text = argument.Remove(0, sServer.Length)
+                End If
+                If argument.ToLower.StartsWith(sTemp) Then
+                    lblDatabase.Text = argument.Remove(0, sTemp.Length)
+                End If
+            Next
+            ' The connection is attempted only when a /svr: argument gave a non-empty name.
+            ' Otherwise a warning is shown and the bar hidden.
+            If lblServer.Text > "" Then
+                cons = New Microsoft.SqlServer.Management.Common.ServerConnection
+                cons.LoginSecure = False
+                cons.Login = "sa"
+                cons.Password = "<password>"
+                cons.ServerInstance = lblServer.Text
+                srv = New Microsoft.SqlServer.Management.Smo.Server(cons)
+                db = srv.Databases(lblDatabase.Text)
+                If IsNothing(db) Then
+                    lblUsado.Text = "DB no encontrada"
+                    ProgressBar1.Value = 0
+                Else
+                    lblUsado.Text = db.Size().ToString() + " Mb.."
+                    ' The designer sets Maximum to 4000, so larger sizes are capped to a full bar,
+                    ' e.g. 5200 MB shows 4000.
+                    ProgressBar1.Value = Math.Min(CInt(db.Size().ToString()), ProgressBar1.Maximum)
+                End If
+                db = Nothing
+                srv = Nothing
+
+            Else
+                lblServer.Text = "Atención !"
+                lblDatabase.Text = "ACCESO INCORRECTO"
+                lblUsado.Text = ""
+                ProgressBar1.Visible = False
+            End If
+        Catch ex As Exception
+            Dim sLog As String = "Load " + DateTime.Now.ToString() + " " + ex.Message()
+            ' Any failure ends here and the form stays open. The relative file name resolves
+            ' against the working directory.
+            My.Computer.FileSystem.WriteAllText(Me.FileName, sLog, True, System.Text.Encoding.ASCII)
+        End Try
+    End Sub
+End Class
