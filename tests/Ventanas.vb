@@ -1,0 +1,78 @@
+Imports System.Threading
+
+' Starts a window program as its users do: its entry point, My.MyApplication.Main, on a thread
+' of its own with the arguments given; then finds its forms and acts on them on that thread.
+Friend Module Ventanas
+
+    Public Function Arrancar(ByVal programa As Reflection.Assembly, ParamArray args As String()) As Thread
+        Dim t As New Thread(Sub() programa.EntryPoint.Invoke(Nothing, New Object() {args}))
+        t.SetApartmentState(ApartmentState.STA)
+        t.IsBackground = True
+        t.Start()
+        Return t
+    End Function
+
+    ' The first open form that fits, waiting up to ten seconds for it.
+    Public Function Esperar(Of T As Form)(Optional ByVal cumple As Func(Of Form, Boolean) = Nothing) As T
+        Dim hasta As Date = Date.Now.AddSeconds(10)
+        Do
+            For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
+                ' The round trip on the form's thread lets its Load end first.
+                If TypeOf f Is T AndAlso f.IsHandleCreated AndAlso EnUI(f, Function() f.Visible) AndAlso (cumple Is Nothing OrElse cumple(f)) Then Return CType(f, T)
+            Next
+            If Date.Now > hasta Then Throw New TimeoutException("No form " & GetType(T).Name)
+            Thread.Sleep(100)
+        Loop
+    End Function
+
+    Public Function EnUI(Of R)(ByVal f As Control, ByVal accion As Func(Of R)) As R
+        Return CType(f.Invoke(accion), R)
+    End Function
+
+    Public Sub EnUI(ByVal f As Control, ByVal accion As Action)
+        f.Invoke(accion)
+    End Sub
+
+    ' Clicks without waiting, for a click that opens a modal window.
+    Public Sub Pulsar(ByVal b As Button)
+        b.BeginInvoke(New Action(AddressOf b.PerformClick))
+    End Sub
+
+    ' Waits for the program's thread to end, that is, for its main form to close.
+    Public Sub Terminar(ByVal t As Thread)
+        Assert.True(t.Join(10000), "the program did not end")
+    End Sub
+
+    ' All the controls of a form, nested ones included.
+    Public Function Controles(ByVal c As Control) As IEnumerable(Of Control)
+        Return c.Controls.Cast(Of Control).SelectMany(Function(h) {h}.Concat(Controles(h)))
+    End Function
+End Module
+
+' A SQL Server of the stand-in for one test: a new folder with the instance V8DATA and the given
+' databases (name and size in MB), named by SQLSERVER_STANDIN_DIR.
+Friend Module ServidorSql
+
+    Public Function Instancia(ParamArray bases As KeyValuePair(Of String, Integer)()) As String
+        Dim raiz As String = Carpeta()
+        Dim inst As String = Directory.CreateDirectory(Path.Combine(raiz, "V8DATA")).FullName
+        Environment.SetEnvironmentVariable("SQLSERVER_STANDIN_DIR", raiz)
+        For Each b In bases
+            Using fs = File.Create(Path.Combine(inst, b.Key & ".mdf"))
+                fs.SetLength(b.Value * 1048576L)
+            End Using
+        Next
+        Return inst
+    End Function
+
+    Public Function Base(ByVal nombre As String, Optional ByVal mb As Integer = 0) As KeyValuePair(Of String, Integer)
+        Return New KeyValuePair(Of String, Integer)(nombre, mb)
+    End Function
+
+    ' A new empty folder, also made the working folder.
+    Public Function Carpeta() As String
+        Dim c As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "pruebas", Guid.NewGuid().ToString("N"))).FullName
+        Directory.SetCurrentDirectory(c)
+        Return c
+    End Function
+End Module
