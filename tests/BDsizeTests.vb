@@ -2,8 +2,10 @@ Imports pw8BD_size
 
 Public Class BDsizeTests
 
+    Private programa As Threading.Thread
+
     Private Function Abrir(ByVal ParamArray args As String()) As frmBD_Tamanyo
-        Arrancar(GetType(frmBD_Tamanyo).Assembly, args)
+        programa = Arrancar(GetType(frmBD_Tamanyo).Assembly, args)
         Return Esperar(Of frmBD_Tamanyo)()
     End Function
 
@@ -13,11 +15,11 @@ Public Class BDsizeTests
         Dim f = Abrir("/svr:.\V8DATA", "/db:PW8_EMP01_A15")
         Assert.Equal("12 Mb..", EnUI(f, Function() f.lblUsado.Text))
         Assert.Equal(12, EnUI(f, Function() f.ProgressBar1.Value))
-        EnUI(f, Sub() f.Close())
+        Cerrar(f, programa)
         f = Abrir("/SVR:.\V8DATA", "/db:GRANDE")
         Assert.Equal("5000 Mb..", EnUI(f, Function() f.lblUsado.Text))
         Assert.Equal(4000, EnUI(f, Function() f.ProgressBar1.Value))
-        EnUI(f, Sub() f.Close())
+        Cerrar(f, programa)
     End Sub
 
     <Fact>
@@ -26,19 +28,18 @@ Public Class BDsizeTests
         Dim f = Abrir("/svr:.\V8DATA", "/db:OTRA")
         Assert.Equal("DB no encontrada", EnUI(f, Function() f.lblUsado.Text))
         Assert.Equal(0, EnUI(f, Function() f.ProgressBar1.Value))
-        EnUI(f, Sub() f.Close())
+        Cerrar(f, programa)
     End Sub
 
     <Fact>
     Public Sub SinServidor_AccesoIncorrecto_YSalirCierra()
         Instancia()
-        Dim t = Arrancar(GetType(frmBD_Tamanyo).Assembly, "/db:PW8_EMP01_A15")
-        Dim f = Esperar(Of frmBD_Tamanyo)()
+        Dim f = Abrir("/db:PW8_EMP01_A15")
         Assert.Equal("Atención !", EnUI(f, Function() f.lblServer.Text))
         Assert.Equal("ACCESO INCORRECTO", EnUI(f, Function() f.lblDatabase.Text))
         Assert.False(EnUI(f, Function() f.ProgressBar1.Visible))
         EnUI(f, Sub() f.butSalir.PerformClick())
-        Terminar(t)
+        Terminar(programa)
     End Sub
 
     <Fact>
@@ -46,7 +47,7 @@ Public Class BDsizeTests
         Dim c = Instancia()
         Dim f = Abrir("/svr:.\OTRA", "/db:PW8_EMP01_A15")
         Assert.Equal("0", EnUI(f, Function() f.lblUsado.Text))
-        EnUI(f, Sub() f.Close())
+        Cerrar(f, programa)
         Dim log = File.ReadAllText(Path.Combine(Directory.GetParent(c).FullName, "pw8BD_size.log"))
         Assert.StartsWith("Load ", log)
         Assert.Contains("OTRA", log)

@@ -29,12 +29,6 @@ Public Class RestaurarTests
         Return f
     End Function
 
-    ' Answers the message box with that title by the button that reads boton.
-    Private Sub Responder(ByVal titulo As String, ByVal boton As String)
-        Dim d = Esperar(Of Form)(Function(x) x.Text = titulo)
-        EnUI(d, Sub() Controles(d).OfType(Of Button).First(Function(x) x.Text.Replace("&", "") = boton).PerformClick())
-    End Sub
-
     <Fact>
     Public Sub Elegir_ExtraeElBakDentro_YNombraLaBase()
         Instancia()
@@ -90,7 +84,6 @@ Public Class RestaurarTests
         Dim f = Elegir(c, "COPIA_EMP01_A2024_01.ZIP")
         Responder("Carpeta...", "OK")
         Assert.False(EnUI(f, Function() f.butComenzar.Enabled))
-        EnUI(f, Sub() f.Close())
-        Terminar(t)
+        Cerrar(f, t)
     End Sub
 End Class

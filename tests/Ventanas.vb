@@ -38,9 +38,40 @@ Friend Module Ventanas
         b.BeginInvoke(New Action(AddressOf b.PerformClick))
     End Sub
 
+    ' Runs a call that shows windows on a UI thread of its own, as a caller's window would.
+    Public Function EnHilo(Of R)(ByVal llamada As Func(Of R)) As R
+        Dim resultado As R
+        Dim t As New Thread(Sub() resultado = llamada())
+        t.SetApartmentState(ApartmentState.STA)
+        t.Start()
+        Terminar(t)
+        Return resultado
+    End Function
+
     ' Waits for the program's thread to end, that is, for its main form to close.
     Public Sub Terminar(ByVal t As Thread)
-        Assert.True(t.Join(10000), "the program did not end")
+        Assert.True(t.Join(10000), "the program did not end: " & String.Join(", ", Application.OpenForms.Cast(Of Form).Select(Function(f) f.GetType().Name & "/" & f.Text & "/" & f.Visible)))
+    End Sub
+
+    ' Answers the message box with that title by the button that reads boton.
+    Public Sub Responder(ByVal titulo As String, ByVal boton As String)
+        Dim d = Esperar(Of Form)(Function(x) x.Text = titulo)
+        EnUI(d, Sub() Controles(d).OfType(Of Button).First(Function(x) x.Text.Replace("&", "") = boton).PerformClick())
+        Do While Application.OpenForms.Cast(Of Form).Contains(d)
+            Thread.Sleep(50)
+        Loop
+        ' A person's pause, so that the dialog's own message loop ends before the next action.
+        Thread.Sleep(500)
+    End Sub
+
+    ' Closes the form, again while a modal window that was closing keeps it from closing, until
+    ' the program's thread ends.
+    Public Sub Cerrar(ByVal f As Form, ByVal t As Thread)
+        Dim hasta As Date = Date.Now.AddSeconds(10)
+        Do
+            If f.IsHandleCreated Then f.BeginInvoke(New Action(AddressOf f.Close))
+        Loop Until t.Join(300) OrElse Date.Now > hasta
+        Terminar(t)
     End Sub
 
     ' All the controls of a form, nested ones included.

@@ -58,7 +58,7 @@ Public Class CapturaPantalla
                 Dim thumb As Image = Image1.GetThumbnailImage(CInt(Sz.Width * 0.25), CInt(Sz.Height * 0.25), Nothing, Nothing)
                 ' The file name is fixed, so each call overwrites the previous snapshot in that
                 ' folder.
-                thumb.Save(sPath & "\desktop.JPG", System.Drawing.Imaging.ImageFormat.Jpeg)
+                thumb.Save(IO.Path.Combine(sPath, "desktop.JPG"), System.Drawing.Imaging.ImageFormat.Jpeg)
             End If
         End If
 

@@ -1,7 +1,6 @@
 Imports System.Net.NetworkInformation
 
-<Runtime.InteropServices.Guid("b67d8589-fe15-4aed-bd97-d5d5c7fa9851"), _
-Microsoft.VisualBasic.ComClass("b67d8589-fe15-4aed-bd97-d5d5c7fa9851", "a3669ba5-131e-4c9a-9d4e-bd685a20839e", "a7125559-23b7-4ec6-b28f-55f1ecb02f50")> _
+<Microsoft.VisualBasic.ComClass("b67d8589-fe15-4aed-bd97-d5d5c7fa9851", "a3669ba5-131e-4c9a-9d4e-bd685a20839e", "a7125559-23b7-4ec6-b28f-55f1ecb02f50")> _
 Public Class Internet
 
     Public Const ClassId As String = "b67d8589-fe15-4aed-bd97-d5d5c7fa9851"

@@ -7,8 +7,7 @@ Imports System.IO
 ''' The GUIDs here and in the constants below are the COM identity of this class; changing them
 ''' breaks existing COM clients until they are registered again.
 ''' </summary>
-<Runtime.InteropServices.Guid("9db378f4-1805-4644-97c4-3904ae9b8961"), _
-Microsoft.VisualBasic.ComClass("9db378f4-1805-4644-97c4-3904ae9b8961", "997355e8-0990-4be2-b2de-1eb8ba507150", "725b042f-ca1e-4f0a-b29f-4e3fdfb973e9")> _
+<Microsoft.VisualBasic.ComClass("9db378f4-1805-4644-97c4-3904ae9b8961", "997355e8-0990-4be2-b2de-1eb8ba507150", "725b042f-ca1e-4f0a-b29f-4e3fdfb973e9")> _
 Public Class MiZIP
 
     Public Const ClassId As String = "9db378f4-1805-4644-97c4-3904ae9b8961"

@@ -2,8 +2,7 @@ Imports System.Drawing.Imaging
 Imports System.Drawing
 Imports System.Resources
 
-<Runtime.InteropServices.Guid("1dcfa87d-5b20-41a6-b291-7933a0436ecd"), _
-Microsoft.VisualBasic.ComClass("1dcfa87d-5b20-41a6-b291-7933a0436ecd", "a4111743-7dd6-4ccd-bab8-49f89e400c43", "a846b554-114d-4007-968f-d943ab6857e1")> _
+<Microsoft.VisualBasic.ComClass("1dcfa87d-5b20-41a6-b291-7933a0436ecd", "a4111743-7dd6-4ccd-bab8-49f89e400c43", "a846b554-114d-4007-968f-d943ab6857e1")> _
 Public Class MisPNG
 
     Public Const ClassId As String = "1dcfa87d-5b20-41a6-b291-7933a0436ecd"

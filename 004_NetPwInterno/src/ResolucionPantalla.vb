@@ -1,7 +1,6 @@
 Imports System.Drawing
 Imports System.Windows.Forms
-<Runtime.InteropServices.Guid("c16ce11a-a397-428a-932d-f02ef7d8e566"), _
-Microsoft.VisualBasic.ComClass("c16ce11a-a397-428a-932d-f02ef7d8e566", "1010bb78-3c30-4797-849f-c94f3cc72751", "94d44e52-b6a2-4ee4-a385-f36aa4cbc4df")> _
+<Microsoft.VisualBasic.ComClass("c16ce11a-a397-428a-932d-f02ef7d8e566", "1010bb78-3c30-4797-849f-c94f3cc72751", "94d44e52-b6a2-4ee4-a385-f36aa4cbc4df")> _
 Public Class ResolucionPantalla
 
     Public Const ClassId As String = "c16ce11a-a397-428a-932d-f02ef7d8e566"

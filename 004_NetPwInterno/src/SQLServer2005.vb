@@ -2,8 +2,7 @@ Imports System.Data.Sql
 Imports System.Data
 Imports System.Data.SqlClient
 
-<Runtime.InteropServices.Guid("53cf57a6-206c-4aef-ae3e-8c31c897e4ac"), _
-Microsoft.VisualBasic.ComClass("53cf57a6-206c-4aef-ae3e-8c31c897e4ac", "6ff64c3e-2be3-4565-92f5-4ea88df74a39", "e442c2ee-3335-434e-997e-321117c2f6ef")> _
+<Microsoft.VisualBasic.ComClass("53cf57a6-206c-4aef-ae3e-8c31c897e4ac", "6ff64c3e-2be3-4565-92f5-4ea88df74a39", "e442c2ee-3335-434e-997e-321117c2f6ef")> _
 Public Class SQLServer2005
 
     Public Const ClassId As String = "53cf57a6-206c-4aef-ae3e-8c31c897e4ac"

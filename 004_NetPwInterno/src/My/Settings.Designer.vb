@@ -42,6 +42,16 @@ Namespace My
                 Return defaultInstance
             End Get
         End Property
+
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.SpecialSettingAttribute(Global.System.Configuration.SpecialSetting.WebServiceUrl),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("http://ws.empresa.example/ws/pw_ws.asmx")>  _
+        Public ReadOnly Property NetPwInterno_dalmemex_www_pw_ws() As String
+            Get
+                Return CType(Me("NetPwInterno_dalmemex_www_pw_ws"),String)
+            End Get
+        End Property
     End Class
 End Namespace
 
