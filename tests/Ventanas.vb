@@ -21,7 +21,7 @@ Friend Module Ventanas
                 If TypeOf f Is T AndAlso f.IsHandleCreated AndAlso EnUI(f, Function() f.Visible) AndAlso (cumple Is Nothing OrElse cumple(f)) Then Return CType(f, T)
             Next
             If Date.Now > hasta Then Throw New TimeoutException("No form " & GetType(T).Name)
-            Thread.Sleep(100)
+            Thread.Sleep(20)
         Loop
     End Function
 
