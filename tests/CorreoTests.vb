@@ -11,11 +11,7 @@ Public Class ServidorCorreo
     Public Sub New()
         File.WriteAllLines(Path.Combine(Buzon, "cuentas.txt"), {"central@empresa.example clave1", "caja@empresa.example clave2",
                                                                 "info@empresa.example <SMTP_PASSWORD>", "licencias@empresa.example clave3"})
-        Dim psi As New ProcessStartInfo("mono", """" & Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Correo.exe") & """ """ & Buzon & """ 25 110")
-        psi.UseShellExecute = False
-        psi.RedirectStandardOutput = True
-        proceso = Process.Start(psi)
-        proceso.StandardOutput.ReadLine()
+        proceso = Lanzar("Correo.exe", Buzon, "25", "110")
     End Sub
 
     ' The messages in an address's mailbox, oldest first.
@@ -41,8 +37,7 @@ Public Class ServidorCorreo
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        proceso.Kill()
-        proceso.WaitForExit()
+        Parar(proceso)
     End Sub
 End Class
 

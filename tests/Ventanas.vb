@@ -107,3 +107,22 @@ Friend Module ServidorSql
         Return c
     End Function
 End Module
+
+' The stand-in servers, started as processes for a test.
+Friend Module Procesos
+
+    ' Starts a stand-in program of the tests' folder and waits for the line it prints when ready.
+    Public Function Lanzar(ByVal programa As String, ByVal ParamArray args As String()) As Process
+        Dim psi As New ProcessStartInfo("mono", String.Join(" ", {Path.Combine(AppDomain.CurrentDomain.BaseDirectory, programa)}.Concat(args).Select(Function(a) """" & a & """")))
+        psi.UseShellExecute = False
+        psi.RedirectStandardOutput = True
+        Dim p = Process.Start(psi)
+        p.StandardOutput.ReadLine()
+        Return p
+    End Function
+
+    Public Sub Parar(ByVal p As Process)
+        p.Kill()
+        p.WaitForExit()
+    End Sub
+End Module
