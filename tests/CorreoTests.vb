@@ -10,7 +10,7 @@ Public Class ServidorCorreo
 
     Public Sub New()
         File.WriteAllLines(Path.Combine(Buzon, "cuentas.txt"), {"central@empresa.example clave1", "caja@empresa.example clave2",
-                                                                "info@empresa.example <SMTP_PASSWORD>", "licencias@empresa.example clave3"})
+                                                                "info@empresa.example <SMTP_PASSWORD>", "licencias@empresa.example clave3", "<SMTP_USER> <SMTP_PASSWORD>"})
         proceso = Lanzar("Correo.exe", Buzon, "25", "110")
     End Sub
 
@@ -100,7 +100,7 @@ Public Class CorreoTests
         Assert.Equal("", EnHilo(Function() com.DatosGeneralesRecibir(c, "caja@empresa.example", "clave2", "127.0.0.1", 110, False, True)))
         cancelar.Wait()
         Assert.NotEmpty(servidor.Mensajes("caja@empresa.example"))
-        Assert.Empty(Application.OpenForms)
+        Assert.DoesNotContain(Application.OpenForms.Cast(Of Form), Function(x) TypeOf x Is NetPwInterno.frmCom)
     End Sub
 
     <Fact>

@@ -17,12 +17,16 @@ Friend Module Ventanas
         Dim hasta As Date = Date.Now.AddSeconds(10)
         Do
             For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
-                ' The round trip on the form's thread lets its Load end first.
-                If TypeOf f Is T AndAlso f.IsHandleCreated AndAlso EnUI(f, Function() f.Visible) AndAlso (cumple Is Nothing OrElse cumple(f)) Then Return CType(f, T)
+                If TypeOf f Is T AndAlso f.IsHandleCreated AndAlso EnUI(f, Function() Mostrada(f)) AndAlso (cumple Is Nothing OrElse cumple(f)) Then Return CType(f, T)
             Next
             If Date.Now > hasta Then Throw New TimeoutException("No form " & GetType(T).Name)
             Thread.Sleep(20)
         Loop
+    End Function
+
+    ' Shown, after its Load has ended: Mono's form marks it in this field.
+    Private Function Mostrada(ByVal f As Form) As Boolean
+        Return f.Visible AndAlso CBool(GetType(Form).GetField("shown_raised", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f))
     End Function
 
     Public Function EnUI(Of R)(ByVal f As Control, ByVal accion As Func(Of R)) As R
@@ -53,16 +57,19 @@ Friend Module Ventanas
         Assert.True(t.Join(10000), "the program did not end: " & String.Join(", ", Application.OpenForms.Cast(Of Form).Select(Function(f) f.GetType().Name & "/" & f.Text & "/" & f.Visible)))
     End Sub
 
-    ' Answers the message box with that title by the button that reads boton.
-    Public Sub Responder(ByVal titulo As String, ByVal boton As String)
+    ' Answers the message box with that title by the button that reads boton; returns its text.
+    Public Function Responder(ByVal titulo As String, ByVal boton As String) As String
         Dim d = Esperar(Of Form)(Function(x) x.Text = titulo)
+        ' Mono's message box paints its text itself, from this field.
+        Dim texto = d.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)?.GetValue(d)
         EnUI(d, Sub() Controles(d).OfType(Of Button).First(Function(x) x.Text.Replace("&", "") = boton).PerformClick())
         Do While Application.OpenForms.Cast(Of Form).Contains(d)
             Thread.Sleep(50)
         Loop
         ' A person's pause, so that the dialog's own message loop ends before the next action.
         Thread.Sleep(500)
-    End Sub
+        Return CStr(texto)
+    End Function
 
     ' Closes the form, again while a modal window that was closing keeps it from closing, until
     ' the program's thread ends.

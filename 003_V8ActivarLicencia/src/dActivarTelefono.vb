@@ -1,0 +1,3 @@
+Public Class dActivarTelefono
+
+End Class
