@@ -100,7 +100,7 @@ Public Class CorreoTests
         Assert.Equal("", EnHilo(Function() com.DatosGeneralesRecibir(c, "caja@empresa.example", "clave2", "127.0.0.1", 110, False, True)))
         cancelar.Wait()
         Assert.NotEmpty(servidor.Mensajes("caja@empresa.example"))
-        Assert.DoesNotContain(Application.OpenForms.Cast(Of Form), Function(x) TypeOf x Is NetPwInterno.frmCom)
+        Assert.DoesNotContain(Application.OpenForms.Cast(Of Form), Function(x) x.GetType().Name = "frmCom")
     End Sub
 
     <Fact>

@@ -1,16 +1,7 @@
 Public Class RefrescarTests
 
-    ' Runs the program as its users do, in the working folder; returns what it printed.
     Private Function Ejecutar(ByVal ParamArray args As String()) As String
-        Dim exe = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "V8RefrescarEjercicios.exe")
-        Dim psi As New ProcessStartInfo("mono", """" & exe & """ " & String.Join(" ", args.Select(Function(a) """" & a & """")))
-        psi.UseShellExecute = False
-        psi.RedirectStandardOutput = True
-        Using p = Process.Start(psi)
-            Dim salida = p.StandardOutput.ReadToEnd()
-            p.WaitForExit()
-            Return salida
-        End Using
+        Return Procesos.Ejecutar(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "V8RefrescarEjercicios.exe"), args)
     End Function
 
     <Fact>

@@ -128,6 +128,21 @@ Friend Module Procesos
         Return p
     End Function
 
+    ' Runs a console program as its users do, in the working folder, a key ready on its input;
+    ' returns what it printed.
+    Public Function Ejecutar(ByVal exe As String, ByVal ParamArray args As String()) As String
+        Dim psi As New ProcessStartInfo("mono", String.Join(" ", {exe}.Concat(args).Select(Function(a) """" & a & """")))
+        psi.UseShellExecute = False
+        psi.RedirectStandardOutput = True
+        psi.RedirectStandardInput = True
+        Using p = Process.Start(psi)
+            p.StandardInput.WriteLine("x")
+            Dim salida = p.StandardOutput.ReadToEnd()
+            p.WaitForExit()
+            Return salida
+        End Using
+    End Function
+
     Public Sub Parar(ByVal p As Process)
         p.Kill()
         p.WaitForExit()
