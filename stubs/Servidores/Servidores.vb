@@ -4,7 +4,7 @@
 '   Servidores.exe visor <port>
 '       the customer display that CamYcaro.EnvioInformacion writes to: it prints each text shown;
 '   Servidores.exe ws <port> [<revisions file>]
-'       the update web service of dalmemex.www.pw_ws (SOAP 1.1 over HttpListener), answering from
+'       the update web service of NetPwInterno's pw_ws proxy (SOAP 1.1 over HttpListener), answering from
 '       a file of revisions, one "version;sector;revision;date" a line (revisiones.txt beside it).
 Imports System.Security.Cryptography
 Imports System.Xml
