@@ -130,6 +130,16 @@ Public Class LicenciaTests
     End Sub
 
     <Fact>
+    Public Sub Intro_PasaAlCampoSiguiente()
+        Dim f = Abrir()
+        Assert.True(EnUI(f, Function() f.txtEmpresa.Focused))
+        ' A real key from the X display, as the keyboard gives it.
+        Process.Start("xdotool", "key Return").WaitForExit()
+        Esperar(Of frmMain)(Function(x) EnUI(x, Function() CType(x, frmMain).txtDireccion.Focused))
+        Cerrar(f, programa)
+    End Sub
+
+    <Fact>
     Public Sub cIniArray_FaltasYEscritura()
         Dim c As New cIniArray
         Dim f = Path.Combine(Carpeta(), "x.ini")
