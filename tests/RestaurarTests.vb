@@ -62,8 +62,12 @@ Public Class RestaurarTests
         Assert.False(File.Exists(Path.Combine(c, Nombre & ".BAK")))
     End Sub
 
-    <Fact>
-    Public Sub ErrorDeRestauracion_CancelarLaSalta()
+    ' An instance that can't be reached: Cancel skips the plain SQL restore, Retry runs it, and
+    ' with no SQL Server here it shows its error.
+    <Theory>
+    <InlineData("Cancel")>
+    <InlineData("Retry")>
+    Public Sub ErrorDeRestauracion(ByVal boton As String)
         Instancia()
         Dim c = Copia(Nombre & ".ZIP")
         Environment.SetEnvironmentVariable("SQLSERVER_STANDIN_DIR", c)
@@ -71,7 +75,8 @@ Public Class RestaurarTests
         Dim f = Elegir(c, Nombre & ".ZIP")
         Esperar(Of frmRestore)(Function(x) EnUI(x, Function() CType(x, frmRestore).butComenzar.Enabled))
         Pulsar(f.butComenzar)
-        Responder("Restore...", "Cancel")
+        Responder("Restore...", boton)
+        If boton = "Retry" Then Assert.NotEmpty(Responder("Error en Restauración alternativa", "OK", 60))
         Terminar(t)
         Assert.False(File.Exists(Path.Combine(c, Nombre & ".BAK")))
     End Sub

@@ -13,8 +13,8 @@ Friend Module Ventanas
     End Function
 
     ' The first open form that fits, waiting up to ten seconds for it.
-    Public Function Esperar(Of T As Form)(Optional ByVal cumple As Func(Of Form, Boolean) = Nothing) As T
-        Dim hasta As Date = Date.Now.AddSeconds(10)
+    Public Function Esperar(Of T As Form)(Optional ByVal cumple As Func(Of Form, Boolean) = Nothing, Optional ByVal segundos As Integer = 10) As T
+        Dim hasta As Date = Date.Now.AddSeconds(segundos)
         Do
             For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
                 If TypeOf f Is T AndAlso f.IsHandleCreated AndAlso EnUI(f, Function() Mostrada(f)) AndAlso (cumple Is Nothing OrElse cumple(f)) Then Return CType(f, T)
@@ -58,8 +58,8 @@ Friend Module Ventanas
     End Sub
 
     ' Answers the message box with that title by the button that reads boton; returns its text.
-    Public Function Responder(ByVal titulo As String, ByVal boton As String) As String
-        Dim d = Esperar(Of Form)(Function(x) x.Text = titulo)
+    Public Function Responder(ByVal titulo As String, ByVal boton As String, Optional ByVal segundos As Integer = 10) As String
+        Dim d = Esperar(Of Form)(Function(x) x.Text = titulo, segundos)
         ' Mono's message box paints its text itself, from this field.
         Dim texto = d.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)?.GetValue(d)
         EnUI(d, Sub() Controles(d).OfType(Of Button).First(Function(x) x.Text.Replace("&", "") = boton).PerformClick())
