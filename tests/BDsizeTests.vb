@@ -11,7 +11,9 @@ Public Class BDsizeTests
 
     <Fact>
     Public Sub BaseConocida_MuestraTamanyo_BarraTopadaA4000()
-        Instancia(Base("PW8_EMP01_A15", 12), Base("GRANDE", 5000))
+        ' The instance takes only the login of the program's settings.
+        pw8BD_size.My.MySettings.Default("Password") = "clave"
+        File.WriteAllText(Path.Combine(Instancia(Base("PW8_EMP01_A15", 12), Base("GRANDE", 5000)), "logins.txt"), "sa clave")
         Dim f = Abrir("/svr:.\V8DATA", "/db:PW8_EMP01_A15")
         Assert.Equal("12 Mb..", EnUI(f, Function() f.lblUsado.Text))
         Assert.Equal(12, EnUI(f, Function() f.ProgressBar1.Value))
@@ -46,7 +48,7 @@ Public Class BDsizeTests
     Public Sub ServidorInalcanzable_EscribeElLog()
         Dim c = Instancia()
         Dim f = Abrir("/svr:.\OTRA", "/db:PW8_EMP01_A15")
-        Assert.Equal("0", EnUI(f, Function() f.lblUsado.Text))
+        Assert.Equal("Error de conexión", EnUI(f, Function() f.lblUsado.Text))
         Cerrar(f, programa)
         Dim log = File.ReadAllText(Path.Combine(Directory.GetParent(c).FullName, "pw8BD_size.log"))
         Assert.StartsWith("Load ", log)

@@ -14,6 +14,23 @@ Public Class RefrescarTests
         Assert.Equal({"Ejer09.02", "Ejer15.01", "Ejer16.01"}, Directory.GetFiles(m).Select(Function(x) Path.GetFileName(x)).OrderBy(Function(x) x))
     End Sub
 
+    ' The login comes from the program's .config file; an instance that refuses it gets no marker.
+    <Fact>
+    Public Sub EntraConElLoginDeSuConfiguracion()
+        File.WriteAllText(Path.Combine(Instancia(Base("PW8_EMP01_A15")), "logins.txt"), "sa clave")
+        Dim cfg = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "V8RefrescarEjercicios.exe.config")
+        Dim original = File.ReadAllText(cfg)
+        Try
+            Ejecutar("/svr:.\V8DATA", "/emp:01", "/sec:A", "/path:.")
+            Assert.Contains("Login failed for user 'sa'", File.ReadAllText("V8RefrescarEjercicios.log"))
+            File.WriteAllText(cfg, original.Replace("YOUR_PASSWORD", "clave"))
+            Ejecutar("/svr:.\V8DATA", "/emp:01", "/sec:A", "/path:.")
+            Assert.True(File.Exists("Ejer15.01"))
+        Finally
+            File.WriteAllText(cfg, original)
+        End Try
+    End Sub
+
     <Fact>
     Public Sub CuatroBasesOMenos_ConservaLasMarcasViejas()
         Instancia(Base("PW8_EMP01_A15"), Base("MASTER"))

@@ -28,8 +28,9 @@ Public Class frmBD_Tamanyo
             If lblServer.Text > "" Then
                 cons = New Microsoft.SqlServer.Management.Common.ServerConnection
                 cons.LoginSecure = False
-                cons.Login = "sa"
-                cons.Password = "<password>"
+                ' The SQL Server login is taken from the program's .config file.
+                cons.Login = My.Settings.Login
+                cons.Password = My.Settings.Password
                 cons.ServerInstance = lblServer.Text
                 srv = New Microsoft.SqlServer.Management.Smo.Server(cons)
                 db = srv.Databases(lblDatabase.Text)
@@ -52,9 +53,11 @@ Public Class frmBD_Tamanyo
                 ProgressBar1.Visible = False
             End If
         Catch ex As Exception
-            Dim sLog As String = "Load " + DateTime.Now.ToString() + " " + ex.Message()
-            ' Any failure ends here and the form stays open. The relative file name resolves
-            ' against the working directory.
+            Dim sLog As String = "Load " + DateTime.Now.ToString() + " " + ex.Message() + vbNewLine
+            ' Any failure ends here and the form stays open, showing the error in place of the
+            ' size; the log holds its message. The relative file name resolves against the
+            ' working directory.
+            lblUsado.Text = "Error de conexión"
             My.Computer.FileSystem.WriteAllText(Me.FileName, sLog, True, System.Text.Encoding.ASCII)
         End Try
     End Sub

@@ -48,8 +48,9 @@ Module mRefresh
         'Se conecta a la instancia
         Conexion = New ServerConnection
         Conexion.LoginSecure = False
-        Conexion.Login = "sa"
-        Conexion.Password = "YOUR_PASSWORD"
+        ' The SQL Server login is taken from the program's .config file.
+        Conexion.Login = My.Settings.Login
+        Conexion.Password = My.Settings.Password
         Conexion.ServerInstance = sSvr_Value
         'Se conecta a la instancia.
         wSvr = New Server(Conexion)
@@ -72,7 +73,7 @@ Module mRefresh
         Call Exit_Apps()
       End If
     Catch ex As Exception
-      Dim Mensaje As String = "Main " & DateTime.Now.ToString & " " & ex.Message
+      Dim Mensaje As String = "Main " & DateTime.Now.ToString & " " & ex.Message & vbNewLine
       ' Appends to a file relative to the current directory.
       My.Computer.FileSystem.WriteAllText(FileName, Mensaje, True, System.Text.Encoding.ASCII)
       Call Exit_Apps()
@@ -85,9 +86,10 @@ Module mRefresh
       Dim clientRoot As String = My.Computer.FileSystem.CombinePath(sPath, "Ejer" & sEjercicio & "." & sEmpresa)
       Dim fileF As IO.FileInfo = My.Computer.FileSystem.GetFileInfo(clientRoot)
       If fileF.Exists = False Then
-        fileF.Create()
+        fileF.Create().Close()
       End If
     Catch ex As Exception
+      My.Computer.FileSystem.WriteAllText(FileName, "Comprueba_Fichero " & DateTime.Now.ToString & " " & ex.Message & vbNewLine, True, System.Text.Encoding.ASCII)
     End Try
   End Sub
 

@@ -25,9 +25,11 @@ Namespace Microsoft.SqlServer.Management.Smo
 
     Public Class Server
         Private ReadOnly instancia As String
+        Private ReadOnly conexion As Common.ServerConnection
 
         Public Sub New(ByVal conexion As Common.ServerConnection)
             Me.New(conexion.ServerInstance)
+            Me.conexion = conexion
         End Sub
 
         Public Sub New(ByVal nombre As String)
@@ -42,6 +44,13 @@ Namespace Microsoft.SqlServer.Management.Smo
                 Dim ruta As String = If(String.IsNullOrEmpty(raiz), "", System.IO.Path.Combine(raiz, nombre))
                 If ruta = "" OrElse Not System.IO.Directory.Exists(ruta) Then
                     Throw New Common.ConnectionFailureException("Failed to connect to server " & instancia & ".")
+                End If
+                ' Where the instance holds a file logins.txt, a SQL Server login must be one of its
+                ' lines "<login> <password>".
+                Dim logins As String = System.IO.Path.Combine(ruta, "logins.txt")
+                If conexion IsNot Nothing AndAlso Not conexion.LoginSecure AndAlso System.IO.File.Exists(logins) AndAlso
+                   Not System.IO.File.ReadAllLines(logins).Contains(conexion.Login & " " & conexion.Password) Then
+                    Throw New Common.ConnectionFailureException("Login failed for user '" & conexion.Login & "'.")
                 End If
                 Return ruta
             End Get

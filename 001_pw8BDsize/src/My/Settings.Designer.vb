@@ -39,6 +39,25 @@ Namespace My
                 Return defaultInstance
             End Get
         End Property
+
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(), _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(), _
+         Global.System.Configuration.DefaultSettingValueAttribute("sa")> _
+        Public ReadOnly Property Login() As String
+            Get
+                Return CType(Me("Login"), String)
+            End Get
+        End Property
+
+        ' The password has no default here: it is read from the program's .config file.
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(), _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(), _
+         Global.System.Configuration.DefaultSettingValueAttribute("")> _
+        Public ReadOnly Property Password() As String
+            Get
+                Return CType(Me("Password"), String)
+            End Get
+        End Property
     End Class
 End Namespace
 
