@@ -43,11 +43,10 @@ Public Class NetPwInternoTests
         Dim cifrado As String = e.Cifrar("Hola, ñandú")
         Assert.NotEqual("Hola, ñandú", cifrado)
         Assert.Equal("Hola, ñandú", e.Descifrar(cifrado))
-        ' RC2 takes the 8-byte key; TripleDES and Rijndael refuse it, which gives "".
-        Assert.Equal("Hola", e.Descifrar(e.Cifrar("Hola", 3), 3))
-        Assert.NotEqual(cifrado, e.Cifrar("Hola, ñandú", 3))
-        Assert.Equal("", e.Cifrar("Hola", 2))
-        Assert.Equal("", e.Cifrar("Hola", 4))
+        For algoritmo = 2 To 4
+            Assert.Equal("Hola, ñandú", e.Descifrar(e.Cifrar("Hola, ñandú", algoritmo), algoritmo))
+            Assert.NotEqual(cifrado, e.Cifrar("Hola, ñandú", algoritmo))
+        Next
         Assert.Equal("", e.Descifrar("no es base64"))
     End Sub
 
@@ -63,7 +62,7 @@ Public Class NetPwInternoTests
     <Fact>
     Public Sub Pantalla_DPIYMiniatura()
         Using g = Graphics.FromHwnd(IntPtr.Zero)
-            Assert.Equal(g.DpiX.ToString(), EnHilo(Function() CreateObject("NetPwInterno.ResolucionPantalla").DPI))
+            Assert.Equal(g.DpiX & "x" & g.DpiY, EnHilo(Function() CreateObject("NetPwInterno.ResolucionPantalla").DPI))
         End Using
         Dim c = Carpeta()
         EnHilo(Function() CreateObject("NetPwInterno.CapturaPantalla").GrabarMiniatura(c))

@@ -119,7 +119,7 @@ Public Class CamYcaro
         strStringWithoutNulls = vstrStringWithNulls
 
         Do While intPosition > 0
-            intPosition = InStr(intPosition, vstrStringWithNulls, vbNullChar)
+            intPosition = InStr(intPosition, strStringWithoutNulls, vbNullChar)
 
             If intPosition > 0 Then
                 strStringWithoutNulls = Left$(strStringWithoutNulls, intPosition - 1) & _

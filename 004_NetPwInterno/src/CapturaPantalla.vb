@@ -26,6 +26,9 @@ Public Class CapturaPantalla
             .CopyFromScreen(0, 0, 0, 0, Sz)
         End With
         Clipboard.SetImage(curBmp)
+        g.Dispose()
+        gC.Dispose()
+        PicBox.Dispose()
     End Sub
     Public Sub Activa(ByVal mForm As Form)
         Dim PicBox As New PictureBox
@@ -39,6 +42,9 @@ Public Class CapturaPantalla
             .CopyFromScreen(mForm.Location.X, mForm.Location.Y, 0, 0, Sz)
         End With
         Clipboard.SetImage(curBmp)
+        g.Dispose()
+        gC.Dispose()
+        PicBox.Dispose()
     End Sub
     Public Sub GrabarCompleta()
     End Sub

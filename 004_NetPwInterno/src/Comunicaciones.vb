@@ -256,9 +256,9 @@ Public Class Comunicaciones
                     If frm.DialogResult = DialogResult.Cancel Then
                         Pop3Client.Disconnect()
                         Cursor.Current = Cursors.Default
-                        ' A cancel returns an empty string even when files were already saved and
-                        ' Resp is "SI".
-                        Return ("")
+                        ' A cancel returns "SI" when files were already saved, since the session
+                        ' end above deletes their messages from the server.
+                        Return Resp
                     End If
 
                     frm.GroupBox1.Text = i & " de " & TotalMensajes

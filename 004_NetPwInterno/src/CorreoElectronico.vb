@@ -101,7 +101,7 @@ Public Class CorreoElectronico
     Public Function EnviarInformeErrores() As String
         Try
             Dim Correo As New System.Net.Mail.MailMessage
-            Dim Texto As String = My.Computer.FileSystem.ReadAllText(FicheroHTML, System.Text.Encoding.UTF7)
+            Dim Texto As String = My.Computer.FileSystem.ReadAllText(FicheroHTML, System.Text.Encoding.UTF8)
             Texto = Replace(Texto, "@Cliente", NombreCliente)
             Texto = Replace(Texto, "@NumeroSerie", NumeroSerie)
             Texto = Replace(Texto, "@IDmaquina", IDMaquina)

@@ -63,6 +63,7 @@ Public Class Encriptado
                 Case pwAlgoritmoEncriptado.pwCD_TripleDES
                     Dim tdes As New TripleDESCryptoServiceProvider()        ' Nuevo objeto
                     tdes.Mode = CipherMode.CBC                              ' Modo
+                    data = System.Text.ASCIIEncoding.ASCII.GetBytes(key.PadRight(16, "X"c))   ' TripleDES necesita 16 bytes
                     If modo = 1 Then
                         enc = tdes.CreateEncryptor(data, System.Text.ASCIIEncoding.ASCII.GetBytes(VecI))
                     ElseIf modo = 2 Then
@@ -79,10 +80,11 @@ Public Class Encriptado
                 Case pwAlgoritmoEncriptado.pwCD_Rijndael
                     Dim rij As New RijndaelManaged()                        ' Nuevo objeto
                     rij.Mode = CipherMode.CBC                               ' Modo
+                    data = System.Text.ASCIIEncoding.ASCII.GetBytes(key.PadRight(32, "X"c))   ' Rijndael necesita 32 bytes de clave y 16 de vector
                     If modo = 1 Then
-                        enc = rij.CreateEncryptor(data, System.Text.ASCIIEncoding.ASCII.GetBytes(VecI))
+                        enc = rij.CreateEncryptor(data, System.Text.ASCIIEncoding.ASCII.GetBytes(VecI.PadRight(16, "X"c)))
                     ElseIf modo = 2 Then
-                        enc = rij.CreateDecryptor(data, System.Text.ASCIIEncoding.ASCII.GetBytes(VecI))
+                        enc = rij.CreateDecryptor(data, System.Text.ASCIIEncoding.ASCII.GetBytes(VecI.PadRight(16, "X"c)))
                     End If
             End Select
             'Conversión del tipo cadena y cifrado de los datos

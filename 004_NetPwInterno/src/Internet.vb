@@ -9,15 +9,16 @@ Public Class Internet
 
     Public Function ExisteConexion(ByVal NumIP_o_URL As String) As Boolean
         Try
-            Dim pingSender As New Ping()
-            Dim reply As PingReply
-            ' This accepts a host name or an IP address and uses the default timeout of 5 seconds.
-            reply = pingSender.Send(NumIP_o_URL)
-            If reply.Status = IPStatus.Success Then
-                Return True
-            Else
-                Return False
-            End If
+            Using pingSender As New Ping()
+                Dim reply As PingReply
+                ' This accepts a host name or an IP address and uses the default timeout of 5 seconds.
+                reply = pingSender.Send(NumIP_o_URL)
+                If reply.Status = IPStatus.Success Then
+                    Return True
+                Else
+                    Return False
+                End If
+            End Using
         Catch ex As Exception
             ' Name-resolution failures land here; a host that drops ICMP also reports False.
             Return False

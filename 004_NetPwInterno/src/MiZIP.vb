@@ -23,13 +23,13 @@ Public Class MiZIP
             ' Only the top-level files are taken; subfolders and their contents are left out.
             Dim filenames As String() = Directory.GetFiles(DirectoryToZip)
 
-            Dim zip As ZipFile = New ZipFile(NombreFicheroZIP)
-            With zip
-                ' False with an empty path flattens the entries into the archive root.
-                .AddFiles(filenames, False, "")
-                .Save()
-                .Dispose()
-            End With
+            Using zip As ZipFile = New ZipFile(NombreFicheroZIP)
+                With zip
+                    ' False with an empty path flattens the entries into the archive root.
+                    .AddFiles(filenames, False, "")
+                    .Save()
+                End With
+            End Using
 
             Return True
         Catch ex As Exception
@@ -44,13 +44,13 @@ Public Class MiZIP
         Try
             If File.Exists(NombreFicheroZIP) Then File.Delete(NombreFicheroZIP)
 
-            Dim zip As ZipFile = New ZipFile(NombreFicheroZIP)
-            With zip
-                ' Unlike Comprimir, this keeps the folder tree, subfolders included.
-                .AddDirectory(DirectoryToZip)
-                .Save()
-                .Dispose()
-            End With
+            Using zip As ZipFile = New ZipFile(NombreFicheroZIP)
+                With zip
+                    ' Unlike Comprimir, this keeps the folder tree, subfolders included.
+                    .AddDirectory(DirectoryToZip)
+                    .Save()
+                End With
+            End Using
 
             Return True
         Catch ex As Exception
@@ -80,13 +80,13 @@ Public Class MiZIP
 
     Public Function Descomprimir(ByVal NombreFicheroZIP As String, ByVal DirectoryToUnZip As String) As Boolean
         Try
-            Dim zip As ZipFile = ZipFile.Read(NombreFicheroZIP)
-            Dim e As ZipEntry
-            For Each e In zip
-                ' Files already in the target folder are replaced without asking.
-                e.Extract(DirectoryToUnZip, ExtractExistingFileAction.OverwriteSilently)
-            Next
-            zip.Dispose()
+            Using zip As ZipFile = ZipFile.Read(NombreFicheroZIP)
+                Dim e As ZipEntry
+                For Each e In zip
+                    ' Files already in the target folder are replaced without asking.
+                    e.Extract(DirectoryToUnZip, ExtractExistingFileAction.OverwriteSilently)
+                Next
+            End Using
             Return True
         Catch ex As Exception
             MsgBox(ex.ToString, MsgBoxStyle.OkOnly, "Error en la Descompresión")

@@ -15,7 +15,7 @@ Public Class ResolucionPantalla
             ' both objects are disposed before returning.
             g = pb.CreateGraphics
             Dim salida As String
-            salida = String.Format(g.DpiX, g.DpiY)
+            salida = String.Format("{0}x{1}", g.DpiX, g.DpiY)
             g.Dispose()
             pb.Dispose()
             Return salida
