@@ -49,9 +49,10 @@ Public Class RestaurarTests
     <Fact>
     Public Sub Comenzar_RestauraLaBase_Al100()
         Dim inst = Instancia(Base(Nombre, 1))
-        Dim c = Copia(Nombre & ".ZIP")
+        ' A lower-case extension: the backup restored is the .BAK inside, and the ZIP is kept.
+        Dim c = Copia(Nombre & ".zip")
         Dim t = Arrancar(GetType(frmRestore).Assembly)
-        Dim f = Elegir(c, Nombre & ".ZIP")
+        Dim f = Elegir(c, Nombre & ".zip")
         Esperar(Of frmRestore)(Function(x) EnUI(x, Function() CType(x, frmRestore).butComenzar.Enabled))
         Dim porcentaje As String = Nothing
         AddHandler f.FormClosing, Sub() porcentaje = f.lblPercent.Text
@@ -60,6 +61,7 @@ Public Class RestaurarTests
         Assert.Equal("100 %", porcentaje)
         Assert.Equal(100000, New FileInfo(Path.Combine(inst, Nombre & ".mdf")).Length)
         Assert.False(File.Exists(Path.Combine(c, Nombre & ".BAK")))
+        Assert.True(File.Exists(Path.Combine(c, Nombre & ".zip")))
     End Sub
 
     ' An instance that can't be reached: Cancel skips the plain SQL restore, Retry runs it, and

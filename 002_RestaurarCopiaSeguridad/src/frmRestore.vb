@@ -86,9 +86,8 @@ Public Class frmRestore
                     ' Si se presiona el botón Ok.
                     txtRuta.Text = .InitialDirectory
                     ZipFileName = .FileName
-                    ' Replace is case-sensitive, so only an upper-case ".ZIP" extension becomes
-                    ' ".BAK".
-                    BakFile = ZipFileName.Replace(".ZIP", ".BAK")
+                    ' The extension becomes ".BAK" whatever the case of ".ZIP".
+                    BakFile = System.IO.Path.ChangeExtension(ZipFileName, ".BAK")
                     ' InStr is 1-based, hence the -1: for "C:\Copias\PW8_X.BAK" it returns 11 and
                     ' Substring(10) keeps "PW8_X.BAK". Without "PW8_" InStr gives 0, so
                     ' Substring(-1) throws into the Catch.
@@ -99,14 +98,15 @@ Public Class frmRestore
                     lblDatabase.Text = lblBakFile.Text.Substring(0, 18)
 
                 ElseIf r = DialogResult.Cancel Then
+                    ZipFileName = ""
                     BakFile = ""
                     lblBakFile.Text = "[Vacio]"
                     lblDatabase.Text = ""
                 End If
 
             End With
-            ' Must run before ZipFile.Read, which uses the fullPathZipFile set here. Cancel keeps
-            ' the last ZipFileName; if none was chosen the path is the folder and Read throws.
+            ' Must run before ZipFile.Read, which uses the fullPathZipFile set here. After Cancel
+            ' the path is the folder and Read throws.
             butComenzar.Enabled = Comprueba_Carpeta_y_Fichero()
 
             zip = ZipFile.Read(fullPathZipFile)
