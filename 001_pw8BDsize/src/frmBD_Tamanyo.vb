@@ -7,20 +7,20 @@ Public Class frmBD_Tamanyo
 
     Private Sub frmBD_Tamanyo_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
-            Dim sTemp, sServer As String
+            Dim sDatabase, sServer As String
             Dim cons As Microsoft.SqlServer.Management.Common.ServerConnection
             Dim srv As Microsoft.SqlServer.Management.Smo.Server
             Dim db As Microsoft.SqlServer.Management.Smo.Database
             sServer = "/svr:"
-            sTemp = "/db:"
+            sDatabase = "/db:"
             For Each argument As String In My.Application.CommandLineArgs
                 ' Only the prefix is lowercased for matching; the value keeps its case. A repeated
                 ' switch overwrites the earlier one.
                 If argument.ToLower.StartsWith(sServer) Then
                     lblServer.Text = argument.Remove(0, sServer.Length)
                 End If
-                If argument.ToLower.StartsWith(sTemp) Then
-                    lblDatabase.Text = argument.Remove(0, sTemp.Length)
+                If argument.ToLower.StartsWith(sDatabase) Then
+                    lblDatabase.Text = argument.Remove(0, sDatabase.Length)
                 End If
             Next
             ' The connection is attempted only when a /svr: argument gave a non-empty name.
@@ -41,7 +41,7 @@ Public Class frmBD_Tamanyo
                     lblUsado.Text = db.Size().ToString() + " Mb.."
                     ' The designer sets Maximum to 4000, so larger sizes are capped to a full bar,
                     ' e.g. 5200 MB shows 4000.
-                    ProgressBar1.Value = Math.Min(CInt(db.Size().ToString()), ProgressBar1.Maximum)
+                    ProgressBar1.Value = Math.Min(CInt(db.Size()), ProgressBar1.Maximum)
                 End If
                 db = Nothing
                 srv = Nothing
