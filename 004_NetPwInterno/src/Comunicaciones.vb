@@ -116,7 +116,7 @@ Public Class Comunicaciones
                 End If
                 ' This lets the progress form repaint and register a cancel between messages.
                 Application.DoEvents()
-                Dim connn As Boolean = False
+                Dim adjuntoGrabado As Boolean = False
                 ' Only the headers are downloaded here. The full message is fetched only when the
                 ' header matches.
                 Dim encabezado As OpenPop.Mime.Header.MessageHeader = Pop3Client.GetMessageHeaders(i)
@@ -135,7 +135,7 @@ Public Class Comunicaciones
                                 Dim filewrite As FileInfo = RutaAdjunto(FullPathFileDatos, adjunto.FileName)
                                 If filewrite Is Nothing Then Continue For
                                 adjunto.SaveToFile(filewrite)
-                                connn = True
+                                adjuntoGrabado = True
                             Next
 
 
@@ -148,7 +148,7 @@ Public Class Comunicaciones
 
                 ' A message is deleted only if at least one attachment was saved. A matching
                 ' message with no attachments stays on the server.
-                If connn = True Then Pop3Client.DeleteMessage(i)
+                If adjuntoGrabado = True Then Pop3Client.DeleteMessage(i)
 
 
             Next
@@ -265,7 +265,7 @@ Public Class Comunicaciones
                     frm.ProgressBar1.Value = i
                 End If
                 Application.DoEvents()
-                Dim connn As Boolean = False
+                Dim adjuntoGrabado As Boolean = False
                 Dim encabezado As OpenPop.Mime.Header.MessageHeader = Pop3Client.GetMessageHeaders(i)
 
                 For Each key As String In encabezado.UnknownHeaders
@@ -278,12 +278,12 @@ Public Class Comunicaciones
                                 Dim filewrite As FileInfo = RutaAdjunto(FullPathFileDatos, adjunto.FileName)
                                 If filewrite Is Nothing Then Continue For
                                 adjunto.SaveToFile(filewrite)
-                                connn = True
+                                adjuntoGrabado = True
                             Next
                         End If
                     Next
                 Next
-                If connn = True Then
+                If adjuntoGrabado = True Then
                     Resp = "SI"
                     Pop3Client.DeleteMessage(i)
                 End If
