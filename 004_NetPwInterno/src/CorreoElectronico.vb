@@ -25,7 +25,7 @@ Public Class CorreoElectronico
     Dim newIDMaquina As String
     Dim newNombreComercial As String
     Dim newClaveSeguridad As String
-    Dim newCorreoClectronico As String
+    Dim newCorreoElectronico As String
     Dim newErrores As String
 
     Public Sub New()
@@ -82,10 +82,10 @@ Public Class CorreoElectronico
     End Property
     Public Property CorreoElectronico() As String
         Get
-            Return newCorreoClectronico
+            Return newCorreoElectronico
         End Get
         Set(ByVal value As String)
-            newCorreoClectronico = value
+            newCorreoElectronico = value
         End Set
     End Property
     Public Property Errores() As String
