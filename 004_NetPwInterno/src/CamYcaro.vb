@@ -31,9 +31,8 @@ Public Class CamYcaro
 
             Dim nstream As NetworkStream = tcp.GetStream()
             Dim str As New StreamWriter(nstream)
-            Dim vstrTextVisorEncriptado, mKey As String
+            Dim vstrTextVisorEncriptado As String
 
-            mKey = "<ENCRYPTION_KEY>"
             vstrTextVisorEncriptado = EncryptString128Bit("PELNEDEX" + vstrTextVisor, "<ENCRYPTION_KEY_32>")
             str.Write(vstrTextVisorEncriptado & "PELNEDEX")
             str.Flush()
