@@ -83,8 +83,8 @@ Module mRefresh
 
   Private Sub Comprueba_Fichero(ByVal sPath As String, ByVal sEmpresa As String, ByVal sEjercicio As String)
     Try
-      Dim clientRoot As String = My.Computer.FileSystem.CombinePath(sPath, "Ejer" & sEjercicio & "." & sEmpresa)
-      Dim fileF As IO.FileInfo = My.Computer.FileSystem.GetFileInfo(clientRoot)
+      Dim sFichero As String = My.Computer.FileSystem.CombinePath(sPath, "Ejer" & sEjercicio & "." & sEmpresa)
+      Dim fileF As IO.FileInfo = My.Computer.FileSystem.GetFileInfo(sFichero)
       If fileF.Exists = False Then
         fileF.Create().Close()
       End If
