@@ -180,29 +180,29 @@ Public Class frmMain_old
     '//////////////////////////////////////////////////////////////////////////////////////////////////////////////////
     '//////////////////////////////////////////////////////////////////////////////////////////////////////////////////
     Private Function ComprobarDatos() As Boolean
-        Dim flagFaltantes As String = ""
+        Dim camposFaltantes As String = ""
 
         If txtCorreoElectronico.Text.Trim = "" Then
-            flagFaltantes = flagFaltantes + "eMail" + vbCrLf
+            camposFaltantes = camposFaltantes + "eMail" + vbCrLf
         End If
 
         If txtPROGNumeroSerie.Text.Trim = "" Then
-            flagFaltantes = flagFaltantes + "Número de Serie" + vbCrLf
+            camposFaltantes = camposFaltantes + "Número de Serie" + vbCrLf
         End If
 
         If txtPROGIdmaquina.Text.Trim = "" Then
-            flagFaltantes = flagFaltantes + "ID máquina" + vbCrLf
+            camposFaltantes = camposFaltantes + "ID máquina" + vbCrLf
         End If
 
         If txtPROGNombreComercial.Text.Trim = "" Then
-            flagFaltantes = flagFaltantes + "Nombre Comercial" + vbCrLf
+            camposFaltantes = camposFaltantes + "Nombre Comercial" + vbCrLf
         End If
 
 
-        If flagFaltantes = "" Then
+        If camposFaltantes = "" Then
             Return True
         Else
-            MessageBox.Show(flagFaltantes, "Faltan los datos:", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            MessageBox.Show(camposFaltantes, "Faltan los datos:", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             Return False
         End If
 
